@@ -28,4 +28,4 @@ if [ -z "$DISPLAY" ]; then
     sleep 1
 fi
 cd "$root"
-MONO_IOMAP=all SystemRoot='C:\WINDOWS' PATH="$here:$PATH" exec mono "$exe"
+LD_PRELOAD="$(dirname "$exe")/libwinpaths.so" MONO_IOMAP=all SystemRoot='C:\WINDOWS' PATH="$here:$PATH" exec mono "$exe"

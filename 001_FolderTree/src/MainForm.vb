@@ -808,15 +808,13 @@ Public Class MainForm
                         Shredder.ShredFolder(thePathParent, 2)
                     End If
                 End If
-                ' theFolder & ".zip" is a bare name, so Rename resolves it against the process's
-                ' current directory. OpenFileDialog leaves that directory set to the chosen file's
-                ' folder because RestoreDirectory is not set. The archive therefore lands beside
-                ' the .cab, and ExtractArchive below resolves theFolder the same way.
-                Rename(OpenFileDialog1.FileName, theFolder + ".zip")
+                ' The archive is renamed beside the .cab, for example D:\Work\Taxes.zip, and
+                ' ExtractArchive below extracts it into thePathParent there.
+                Rename(OpenFileDialog1.FileName, thePathParent + ".zip")
                 theProgressBar.PauseProgress(100000)
                 theProgressBar.ProgressBar1.Value = 10
                 Dim Extract As New Compression()
-                Extract.ExtractArchive(theFolder + ".zip", theFolder)
+                Extract.ExtractArchive(thePathParent + ".zip", thePathParent)
                 theProgressBar.PauseProgress(200000)
                 theProgressBar.ProgressBar1.Value = 20
                 Do Until theProgressBar.ProgressBar1.Value = 70
@@ -828,7 +826,7 @@ Public Class MainForm
                 ' then moved to that name plus ".rem", for example Taxes.cab.rem, and is shredded
                 ' and deleted further down.
                 If fso.FileExists(OpenFileDialog1.FileName) = False Then
-                    Rename(theFolder + ".zip", OpenFileDialog1.FileName + ".rem")
+                    Rename(thePathParent + ".zip", OpenFileDialog1.FileName + ".rem")
                 End If
                 theProgressBar.PauseProgress(2000)
                 MsgBox("YOUR FOLDER HAS BEEN UNLOCKED. The remnants of the procedure will be shredded.", MsgBoxStyle.Information)
