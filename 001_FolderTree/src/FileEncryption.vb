@@ -14,7 +14,7 @@ Module FileEncryption
         Dim outputFileName As String = strFolder
         Dim bKey() As Byte = System.Text.Encoding.ASCII.GetBytes(sKey.ToCharArray)
         Dim size As Long
-        Dim bytesProcessed As Long = 8
+        Dim bytesProcessed As Long = 0
         Try
             Dim Index() As String = outputFileName.Split("\")
             Dim maximum As Integer = UBound(Index)
