@@ -54,4 +54,57 @@ Public Class CabinetTests
         main.Close()
     End Sub
 
+    <Fact>
+    Public Sub YesToRenameTakesTheNameTypedInThePanel()
+        Dim folder As String = MakeFolder("Taxes", "a.txt")
+        Dim main As MainForm = StartMain()
+        Choose(main, folder)
+        Using answers As New Answers(DialogResult.Yes)
+            Click(main, "ProtectCabBtn")
+        End Using
+        Find(Of TextBox)(main, "Panel1TextBox").Text = "Misc"
+        Using answers As New Answers(DialogResult.Yes)
+            Click(main, "RenameBtn1")
+        End Using
+        Assert.Equal({Work & "/Misc" & Marker}, Directory.GetDirectories(Work))
+        Choose(main, Work & "/Misc" & Marker)
+        Using answers As New Answers(DialogResult.Yes)
+            Click(main, "UnprotectCabBtn")
+        End Using
+        Find(Of TextBox)(main, "Panel2TextBox").Text = "Bills"
+        Using answers As New Answers(DialogResult.Yes)
+            Click(main, "RenameBtn2")
+        End Using
+        Assert.True(File.Exists(Work & "/Bills/a.txt"))
+        Assert.Single(Directory.GetDirectories(Work))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NoToOverwritingAnExistingCabinetLeavesBothFolders()
+        Dim folder As String = MakeFolder("Taxes", "a.txt")
+        MakeFolder("Taxes" & Marker, "old.txt")
+        Dim main As MainForm = StartMain()
+        Choose(main, folder)
+        Using answers As New Answers(DialogResult.No, DialogResult.No)
+            Click(main, "ProtectCabBtn")
+        End Using
+        Assert.True(File.Exists(folder & "/a.txt"))
+        Assert.True(File.Exists(folder & Marker & "/old.txt"))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TakingOutAFolderThatIsNoCabinetIsRefused()
+        Dim folder As String = MakeFolder("Taxes")
+        Dim main As MainForm = StartMain()
+        Choose(main, folder)
+        Using answers As New Answers(DialogResult.No)
+            Click(main, "UnprotectCabBtn")
+            Assert.Equal("Unable to remove security. Security may already have been removed.", answers.Messages.Last())
+        End Using
+        Assert.True(Directory.Exists(folder))
+        main.Close()
+    End Sub
+
 End Class

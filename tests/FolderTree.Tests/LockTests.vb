@@ -1,4 +1,5 @@
 Imports FolderTree
+Imports FolderLock
 Imports ICSharpCode.SharpZipLib.Zip
 
 ''' <summary>
@@ -48,6 +49,34 @@ Public Class LockTests
         End Using
         Assert.Equal({Work & "/a.txt"}, Directory.GetFileSystemEntries(Work))
         Assert.Equal("content of a.txt", File.ReadAllText(Work & "/a.txt"))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NoToOverwritingALockedFolderChangesNothing()
+        Dim folder As String = MakeFolder("Taxes", "a.txt")
+        File.WriteAllText(folder & ".cab", "old")
+        Dim main As MainForm = StartMain()
+        Choose(main, folder)
+        Using answers As New Answers(DialogResult.Yes, DialogResult.No)
+            Click(main, "LockFolderBtn")
+        End Using
+        Assert.True(File.Exists(folder & "/a.txt"))
+        Assert.Equal("old", File.ReadAllText(folder & ".cab"))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UnlockingALockedFolderAsAFileLeavesItUnlockedInAFolder()
+        Dim folder As String = MakeFolder("Taxes", "a.txt", "b.txt")
+        Call New Compression().ZipFolder(folder, folder & ".cab")
+        Directory.Delete(folder, True)
+        Dim main As MainForm = StartMain()
+        Using answers As New Answers(DialogResult.Yes, folder & ".cab", DialogResult.Yes, DialogResult.No)
+            Click(main, "UnlockFileBtn")
+            Assert.Contains(answers.Messages, Function(text) text.StartsWith("The file you are attempting to unlock appears to actually be a folder"))
+        End Using
+        Assert.Equal(2, Directory.GetFiles(folder & ".cab1").Length)
         main.Close()
     End Sub
 
