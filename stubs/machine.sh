@@ -16,7 +16,7 @@ for key in garlarix/cabinets/settings \
            microsoft/windows/currentversion/run; do
     mkdir -p "$hkcu/$key"
 done
-mkdir -p /etc/mono/registry/ClassesRoot/directory
+mkdir -p /etc/mono/registry/ClassesRoot/directory 2>/dev/null || echo "HKEY_CLASSES_ROOT (/etc/mono/registry) is not writable: The Closet can not add its menu."
 
 mkdir -p "$root/C:/WINDOWS" \
          "$root/C:/Documents and Settings/$user/My Documents" \
