@@ -16,7 +16,10 @@ Public Class Encrypter
         If OpenFileDialog1.ShowDialog() = DialogResult.Cancel Then Exit Sub
         Dim theFile As String = OpenFileDialog1.FileName
         If MessageBox.Show("The file..." + vbNewLine + theFile + vbNewLine + "will be encrypted. Do you want to continue?", "Encrypt ?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then Exit Sub
-        FileEncryption.EncryptFile(theFile)
+        If FileEncryption.EncryptFile(theFile) = False Then
+            MsgBox("Your file could not be encrypted. It may be open in another program, or you may not be allowed to write to it or to the C:\ drive.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         MsgBox("Your file has been encrypted.", MsgBoxStyle.Information)
     End Sub
 

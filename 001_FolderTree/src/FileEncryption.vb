@@ -6,28 +6,31 @@ Imports System.IO
 
 Module FileEncryption
     Private fso As New FileSystemObject
-    Private iv() As Byte = New Byte() {&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
-    Private sKey As String = "REPLACE-WITH-YOUR-32-BYTE-KEY!!!"
 
-    Function EncryptFile(ByVal strFolder As String)
+    ''' <summary>
+    ''' Each file is encrypted with a key and IV of its own that RijndaelManaged makes at random and
+    ''' nothing keeps. False, with the file left as it was, when it could not be encrypted.
+    ''' </summary>
+    Function EncryptFile(ByVal strFolder As String) As Boolean
         Dim inputFileName As String = strFolder
         Dim outputFileName As String = strFolder
-        Dim bKey() As Byte = System.Text.Encoding.ASCII.GetBytes(sKey.ToCharArray)
         Dim size As Long
         Dim bytesProcessed As Long = 0
+        Dim fsIn As FileStream = Nothing
+        Dim fsOut As FileStream = Nothing
         Try
             Dim Index() As String = outputFileName.Split("\")
             Dim maximum As Integer = UBound(Index)
             Dim TempFile As String
             TempFile = "C:\00000001"
-            Dim fsIn As FileStream = New FileStream(inputFileName, FileMode.Open, FileAccess.Read)
-            Dim fsOut As FileStream = New FileStream(TempFile, FileMode.OpenOrCreate, FileAccess.Write)
+            fsIn = New FileStream(inputFileName, FileMode.Open, FileAccess.Read)
+            fsOut = New FileStream(TempFile, FileMode.OpenOrCreate, FileAccess.Write)
             fsOut.SetLength(0)
             Dim bytebuffer(5128) As Byte
             Dim bytesRead As Integer
             size = fsIn.Length
             Dim rijndaelManaged As RijndaelManaged = New RijndaelManaged
-            Dim transform As ICryptoTransform = rijndaelManaged.CreateEncryptor(bKey, iv)
+            Dim transform As ICryptoTransform = rijndaelManaged.CreateEncryptor()
             Dim cryptostream As CryptoStream = New CryptoStream(fsOut, transform, CryptoStreamMode.Write)
             Do While bytesProcessed < size
                 bytesRead = fsIn.Read(bytebuffer, 0, 5128)
@@ -39,7 +42,11 @@ Module FileEncryption
             fsOut.Close()
             FileCopy(TempFile, strFolder)
             fso.DeleteFile(TempFile, True)
+            Return True
         Catch ex As Exception
+            If Not (fsIn Is Nothing) Then fsIn.Close()
+            If Not (fsOut Is Nothing) Then fsOut.Close()
+            Return False
         End Try
     End Function
 

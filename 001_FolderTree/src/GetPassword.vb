@@ -43,7 +43,7 @@ Public Class GetPassword
                     Do Until z = 10000
                         z = z + 1
                     Loop
-                    File.Create("C:\Program Files\Cabinets\EULA.rtf")
+                    File.Create("C:\Program Files\Cabinets\EULA.rtf").Close()
                 End If
                 If File.Exists("C:\Program Files\Cabinets\Readme.txt") = True Then
                     File.Move("C:\Program Files\Cabinets\Readme.txt", "C:\Users" + "\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\" + "Readme.txt")
@@ -51,7 +51,7 @@ Public Class GetPassword
                     Do Until z = 10000
                         z = z + 1
                     Loop
-                    File.Create("C:\Program Files\Cabinets\Readme.txt")
+                    File.Create("C:\Program Files\Cabinets\Readme.txt").Close()
                 End If
                 File.Copy("C:\Program Files\Cabinets\Interop.IWshRuntimeLibrary.dll", "C:\Users" + "\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\" + "Interop.IWshRuntimeLibrary.dll")
                 File.Copy("C:\Program Files\Cabinets\ICSharpCode.SharpZipLib.dll", "C:\Users" + "\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\" + "ICSharpCode.SharpZipLib.dll")
@@ -78,7 +78,7 @@ Public Class GetPassword
                     Do Until z = 10000
                         z = z + 1
                     Loop
-                    File.Create("C:\Program Files\Cabinets\EULA.rtf")
+                    File.Create("C:\Program Files\Cabinets\EULA.rtf").Close()
                 End If
                 If File.Exists("C:\Program Files\Cabinets\Readme.txt") = True Then
                     File.Move("C:\Program Files\Cabinets\Readme.txt", "C:\Documents and Settings" + "\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\" + "Readme.txt")
@@ -86,7 +86,7 @@ Public Class GetPassword
                     Do Until z = 10000
                         z = z + 1
                     Loop
-                    File.Create("C:\Program Files\Cabinets\Readme.txt")
+                    File.Create("C:\Program Files\Cabinets\Readme.txt").Close()
                 End If
                 File.Copy("C:\Program Files\Cabinets\Interop.IWshRuntimeLibrary.dll", "C:\Documents and Settings" + "\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\" + "Interop.IWshRuntimeLibrary.dll")
                 File.Copy("C:\Program Files\Cabinets\ICSharpCode.SharpZipLib.dll", "C:\Documents and Settings" + "\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\" + "ICSharpCode.SharpZipLib.dll")
@@ -105,7 +105,7 @@ Public Class GetPassword
                     z = z + 1
                 Loop
                 On Error Resume Next
-                File.Create("C:\Program Files\Cabinets\Purchase.txt")
+                File.Create("C:\Program Files\Cabinets\Purchase.txt").Close()
                 On Error Resume Next
                 File.Delete("C:\Program Files\Cabinets\Purchase.url")
             End If
@@ -122,10 +122,17 @@ Public Class GetPassword
         CheckPassword()
     End Sub
 
+    ''' <summary>
+    ''' With no password file (GetPassword_Load could not make it) the password is blank, as in
+    ''' the empty file that GetPassword_Load makes.
+    ''' </summary>
     Private Sub CheckPassword()
-        Dim sr As StreamReader = File.OpenText(winroot + "\pltQr01w.sys")
-        Dim pwd As String = sr.ReadToEnd
-        sr.Close()
+        Dim pwd As String = ""
+        If File.Exists(winroot + "\pltQr01w.sys") Then
+            Dim sr As StreamReader = File.OpenText(winroot + "\pltQr01w.sys")
+            pwd = sr.ReadToEnd
+            sr.Close()
+        End If
         If txtPassword.Text = pwd Then
             Me.Hide()
             Me.DialogResult = DialogResult.OK

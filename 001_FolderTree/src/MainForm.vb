@@ -544,34 +544,33 @@ Public Class MainForm
             theProgressBar.ProgressBar1.Value = 20
             theProgressBar.PauseProgress(100000)
             SetAttr(folderpath + ".zip", vbHidden)
-            ' This loop ends only when folderpath & "1" exists. A failed MoveFolder, such as
-            ' access denied (error 70), is skipped and tried again after the pause.
-            Do
-                theProgressBar.PauseProgress(300000)
-                If fso.FolderExists(folderpath) = True Then
-                    'Error Code For Access Denied: 70. It can also indicate Q drive (read-only).
-                    On Error Resume Next
-                    ' The original folder is moved aside to a sibling name before it is shredded.
-                    ' For example, D:\Work\Taxes becomes D:\Work\Taxes1.
-                    fso.MoveFolder(folderpath, folderpath + "1")
-                End If
-                theProgressBar.PauseProgress(100000)
-                If fso.FolderExists(folderpath + "1") = False Then
-                    'Error Code For Access Denied: 70. It can also indicate Q drive (read-only).
-                    On Error Resume Next
-                Else
-                    Exit Do
-                End If
+            ' The original folder is moved aside to a free sibling name before it is shredded. For
+            ' example, D:\Work\Taxes becomes D:\Work\Taxes1, or D:\Work\Taxes11 where Taxes1 exists.
+            Dim asideFolder As String = folderpath + "1"
+            Do While fso.FolderExists(asideFolder)
+                asideFolder = asideFolder + "1"
             Loop
+            ' A failed MoveFolder, such as access denied (error 70), is skipped. The hidden zip is then
+            ' removed, so no .cab is made and the error below is reported with the folder untouched.
+            theProgressBar.PauseProgress(300000)
+            If fso.FolderExists(folderpath) = True Then
+                'Error Code For Access Denied: 70. It can also indicate Q drive (read-only).
+                On Error Resume Next
+                fso.MoveFolder(folderpath, asideFolder)
+            End If
+            theProgressBar.PauseProgress(100000)
+            If fso.FolderExists(asideFolder) = False Then
+                fso.DeleteFile(folderpath + ".zip", True)
+            End If
             theProgressBar.PauseProgress(100000)
             Dim aaa1200 As Integer
             If aaa1200 = 0 Then
                 theProgressBar.ProgressBar1.Value = 30
             End If
             aaa1200 = 1
-            If fso.FolderExists(folderpath + "1") Then
+            If fso.FolderExists(asideFolder) Then
                 Dim TheShredder As New TheNoErrorShredder
-                TheShredder.ShredFolder(folderpath + "1", 2)
+                TheShredder.ShredFolder(asideFolder, 2)
             End If
             Dim aaa1201 As Integer
             If aaa1201 = 0 Then
@@ -592,7 +591,7 @@ Public Class MainForm
                 theProgressBar.Hide()
                 theProgressBar.ProgressBar1.Value = 0
                 theProgressBar.Close()
-                theProgressBar = Nothing
+                theProgressBar = New ProgressBar
                 MsgBox("There was an error.", MsgBoxStyle.Exclamation)
                 Reset()
                 Me.Show()
@@ -686,7 +685,11 @@ Public Class MainForm
                 theProgressBar.PauseProgress(200000)
                 OpenFileDialog1.Dispose()
                 theProgressBar.Hide()
-                If MessageBox.Show("Your file has been locked. Do you want to shred the original file ?", "Destroy the original ?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+                ' A zip or rename that failed under On Error Resume Next leaves no .cab, or leaves the
+                ' zip beside an older .cab; the original is then kept.
+                If fso.FileExists(theFilePath + ".zip") Or fso.FileExists(theFilePath + ".cab") = False Then
+                    MsgBox("There was an error. Your file has not been locked.", MsgBoxStyle.Exclamation)
+                ElseIf MessageBox.Show("Your file has been locked. Do you want to shred the original file ?", "Destroy the original ?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     Dim TheShredder As New TheNoErrorShredder
                     ' The shredded original is given a .txt name on C:\ so the user can open and
                     ' inspect it. It is then renamed without an extension and deleted.
@@ -814,7 +817,20 @@ Public Class MainForm
                 theProgressBar.PauseProgress(100000)
                 theProgressBar.ProgressBar1.Value = 10
                 Dim Extract As New Compression()
+                Err.Clear()
                 Extract.ExtractArchive(thePathParent + ".zip", thePathParent)
+                ' An archive that could not be extracted whole goes back to its .cab name, and nothing
+                ' is shredded.
+                If Err.Number <> 0 Then
+                    Rename(thePathParent + ".zip", OpenFileDialog1.FileName)
+                    Me.Hide()
+                    theProgressBar.Hide()
+                    theProgressBar.ProgressBar1.Value = 0
+                    MsgBox("There was an error. The locked folder is left as it was.", MsgBoxStyle.Exclamation)
+                    Reset()
+                    Me.Show()
+                    Exit Sub
+                End If
                 theProgressBar.PauseProgress(200000)
                 theProgressBar.ProgressBar1.Value = 20
                 Do Until theProgressBar.ProgressBar1.Value = 70
@@ -863,10 +879,12 @@ Public Class MainForm
                 If vis1 = 1 Then
                     Akey.SetValue("Hidden", 0)
                     Akey.SetValue("ShowSuperHidden", 0)
+                    Akey.SetValue("HideFileExt", 1)
                 Else
                     If MessageBox.Show("Do you want your 'Hidden' and 'System' files/folders to remain visible ?" + vbNewLine + "('No' -is the suggested answer.)", "Remain Visible ?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                         Akey.SetValue("Hidden", 0)
                         Akey.SetValue("ShowSuperHidden", 0)
+                        Akey.SetValue("HideFileExt", 1)
                     End If
                 End If
                 theProgressBar.PauseProgress(2000)
@@ -957,7 +975,20 @@ Public Class MainForm
                 ' The file is extracted into a sibling folder named after the archive plus "1".
                 ' For example, D:\a.txt.cab is renamed to D:\a.txt.cab.zip and extracted into
                 ' D:\a.txt.cab1.
+                Err.Clear()
                 Extract.ExtractArchive(OpenFileDialog1.FileName + ".zip", OpenFileDialog1.FileName + "1")
+                ' An archive that could not be extracted whole goes back to its .cab name, and nothing
+                ' is shredded.
+                If Err.Number <> 0 Then
+                    Rename(OpenFileDialog1.FileName + ".zip", OpenFileDialog1.FileName)
+                    Me.Hide()
+                    theProgressBar.Hide()
+                    theProgressBar.ProgressBar1.Value = 0
+                    MsgBox("There was an error. The locked file is left as it was.", MsgBoxStyle.Exclamation)
+                    Reset()
+                    Me.Show()
+                    Exit Sub
+                End If
                 theProgressBar.PauseProgress(200000)
                 theProgressBar.ProgressBar1.Value = 20
                 Do Until theProgressBar.ProgressBar1.Value = 70
@@ -966,9 +997,15 @@ Public Class MainForm
                 Loop
                 theProgressBar.PauseProgress(2000)
                 If fso.FileExists(OpenFileDialog1.FileName + ".zip") Then Rename(OpenFileDialog1.FileName + ".zip", "C:\00010001.txt")
-                ' This loop ends only when C:\00010001.txt exists. The shred runs only once the
+                ' A remnant that could not be moved to C:\ is shredded and removed where it is.
+                If fso.FileExists(OpenFileDialog1.FileName + ".zip") Then
+                    Dim Remnant As New TheNoErrorShredder
+                    Remnant.ShredFile(OpenFileDialog1.FileName + ".zip", 1, False)
+                    Remnant.RenameAndRemoveFiles(OpenFileDialog1.FileName + ".zip")
+                End If
+                ' These loops run only while C:\00010001.txt exists. The shred runs only once the
                 ' moved archive is in place.
-                Do
+                Do While fso.FileExists("C:\00010001.txt")
                     theProgressBar.PauseProgress(2000)
                     If fso.FileExists("C:\00010001.txt") Then
                         Dim Shredder As New TheNoErrorShredder
@@ -976,8 +1013,8 @@ Public Class MainForm
                         Exit Do
                     End If
                 Loop
-                MsgBox("A remnant file, if you want to inspect it, has been shredded, renamed and located here...  C:\00010001.txt. It will be removed when you click 'OK'", MsgBoxStyle.Information)
-                Do
+                If fso.FileExists("C:\00010001.txt") Then MsgBox("A remnant file, if you want to inspect it, has been shredded, renamed and located here...  C:\00010001.txt. It will be removed when you click 'OK'", MsgBoxStyle.Information)
+                Do While fso.FileExists("C:\00010001.txt")
                     theProgressBar.PauseProgress(2000)
                     If fso.FileExists("C:\00010001.txt") Then
                         Rename("C:\00010001.txt", "C:\00010001")
@@ -990,7 +1027,7 @@ Public Class MainForm
                 theProgressBar.PauseProgress(100)
                 Dim TheFile As String
                 If fso.FolderExists(theUnlockedFolder) Then
-                    ' GetFiles lists only top-level files. Anything other than at most one file
+                    ' GetFiles lists only top-level files. Anything other than exactly one file
                     ' means the archive held a folder's contents, and the extracted folder is left
                     ' in place.
                     Dim theFiles As String() = System.IO.Directory.GetFiles(theUnlockedFolder)
@@ -998,7 +1035,7 @@ Public Class MainForm
                     For Each TheFile In theFiles
                         z = z + 1
                     Next
-                    If z > 1 Then
+                    If z <> 1 Then
                         theProgressBar.Hide()
                         MsgBox("The file you are attempting to unlock appears to actually be a folder, rather than a file. As a result, this process will stop. The folder that has been unlocked is located here... " + ControlChars.NewLine + "     " + ControlChars.NewLine + theUnlockedFolder + ControlChars.NewLine + "     " + ControlChars.NewLine + "You need to make note of the above location and make any corrections you may need to that folder." + ControlChars.NewLine + "     " + ControlChars.NewLine + "Be careful in the future to use the 'Unlock a Folder' button when unlocking a folder.", MsgBoxStyle.Exclamation)
                         If vis1 = 1 Then
@@ -1020,7 +1057,7 @@ Public Class MainForm
                         Exit Sub
                     End If
                     ' TheFile still holds the last entry from the counting loop. That is the only
-                    ' file, because more than one file has already ended the handler above.
+                    ' file, because any other count has already ended the handler above.
                     Dim theExFileName As String = fso.GetFileName(TheFile)
                     For Each TheFile In theFiles
                         ' An existing file with the same name in the parent folder is renamed
@@ -1036,6 +1073,8 @@ Public Class MainForm
                     ' The emptied extraction folder is moved to a fixed name on C:\ and deleted
                     ' from there.
                     Rename(theUnlockedFolder, "C:\abc123")
+                    ' A folder on another drive can not be moved to C:\, and is removed where it is.
+                    If fso.FolderExists(theUnlockedFolder) Then fso.DeleteFolder(theUnlockedFolder, True)
                     theProgressBar.PauseProgress(100)
                     If fso.FolderExists("C:\abc123") Then
                         MsgBox("A remnant folder is located here... C:\abc123" + ControlChars.NewLine + "     " + ControlChars.NewLine + "It will be removed when you click 'OK'", MsgBoxStyle.Information)
@@ -1206,7 +1245,7 @@ Public Class MainForm
             End If
             Dim a As String
             a = "C:\Program Files\Cabinets\Tray Folder.exe"
-            Dim r As Integer = ShellExecute(0, "Open", "C:\Program Files\Cabinets\Tray Folder.exe", vbNullString, "C:\Program Files\Cabinets\Tray Folder.exe", SW_SHOWNORMAL)
+            Dim r As Integer = ShellExecute(0, "Open", "C:\Program Files\Cabinets\Tray Folder.exe", vbNullString, "C:\Program Files\Cabinets", SW_SHOWNORMAL)
             If System.IO.File.Exists("C:\Program Files\Cabinets\Tray Folder.lnk") Then
                 On Error Resume Next
                 ' The presence of the Application Data folder for this program is taken as the
@@ -1512,14 +1551,14 @@ Public Class MainForm
                 If fso.FileExists("C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\Readme.txt") Then
                     Dim theFile As String = "C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\Readme.txt"
                     Dim r As Integer = ShellExecute(0, "Open", "C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\Readme.txt", _
-                    vbNullString, "C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\Readme.txt", SW_SHOWNORMAL)
+                    vbNullString, "C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets", SW_SHOWNORMAL)
                 End If
             Else
                 On Error Resume Next
                 If fso.FileExists("C:\Documents and Settings\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\Readme.txt") Then
                     Dim theFile As String = "C:\Documents and Settings\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\Readme.txt"
                     Dim r As Integer = ShellExecute(0, "Open", "C:\Documents and Settings\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\Readme.txt", _
-                    vbNullString, "C:\Documents and Settings\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\Readme.txt", SW_SHOWNORMAL)
+                    vbNullString, "C:\Documents and Settings\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets", SW_SHOWNORMAL)
                 End If
             End If
         End If

@@ -57,7 +57,7 @@ Public Class TheCheckShredder
 
     ''' <summary>
     ''' Shreds the folder's contents, renames the folder itself to a free number, and deletes it
-    ''' after a last confirmation. Any exception ends the run with no message.
+    ''' after a last confirmation. Any exception ends the run with a message that names it.
     ''' </summary>
     Public Function ShredFolder(ByVal strFolder As String, ByVal intOverwriteNum As Integer)
         Try
@@ -100,6 +100,7 @@ Public Class TheCheckShredder
                 fso.DeleteFolder(theContainer & "\" & newUnique, True)
             End If
         Catch ex As Exception
+            MsgBox("The procedure has stopped. " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 Leave:
     End Function
@@ -227,7 +228,7 @@ Leave:
                 Dim objFilenumStream As FileStream = New FileStream(strFile, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
                 objFilenumStream.Seek(0, SeekOrigin.Begin)
                 Thread.Sleep(10)
-                For intScrummy = 0 To intFileLength
+                For intScrummy = 0 To intFileLength - 1
                     ' Writes the single byte for this pass, so each pass fills the file with one
                     ' repeated value.
                     objFilenumStream.Write(bFill, intFilenumInteger, 1)
@@ -238,6 +239,7 @@ Leave:
             Next
             System.Threading.Thread.Sleep(100)
         Catch ex As Exception
+            If blnDisplayError Then MsgBox("This file could not be overwritten... " & strFile & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Function
     ''' <summary>

@@ -142,7 +142,7 @@ Public Class TheNoErrorShredder
         fs = New FileStream(strFile, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
         fs.Seek(0, SeekOrigin.Begin)
         Thread.Sleep(10)
-        For CharCounter = 0 To FileLength
+        For CharCounter = 0 To FileLength - 1
           fs.Write(inputbyte, FileCounter, 1)
         Next CharCounter
         Thread.Sleep(10)
@@ -153,6 +153,7 @@ Public Class TheNoErrorShredder
       Thread.Sleep(100)
 
     Catch ex As Exception
+      If blnDisplayError Then MsgBox("This file could not be overwritten... " & strFile & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
     End Try
 
   End Function

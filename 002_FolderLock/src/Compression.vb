@@ -51,10 +51,12 @@ Public Class Compression
             ent.ExternalFileAttributes = finfo.Attributes
             ent.DateTime = finfo.LastWriteTime
             ent.Size = finfo.Length
-            Me.WriteFileData(output, input, ent)
-
-            ' Close the file
-            input.Close()
+            Try
+                Me.WriteFileData(output, input, ent)
+            Finally
+                ' Close the file
+                input.Close()
+            End Try
         Next
         For Each folder As String In Directory.GetDirectories(root + "\" + subFolder)
             Dim newFolder As String = folder
@@ -90,8 +92,9 @@ Public Class Compression
         ent.DateTime = finfo.LastWriteTime
         ent.Size = finfo.Length
         Dim input As FileStream = File.OpenRead(source)
-        Dim output As ZipOutputStream = New ZipOutputStream(File.Create(dest))
+        Dim output As ZipOutputStream
         Try
+            output = New ZipOutputStream(File.Create(dest))
             WriteFileData(output, input, ent)
         Finally
             Try
@@ -111,11 +114,12 @@ Public Class Compression
         Dim entry As ZipEntry = Nothing ' Initial value
         Dim buffer(4096) As Byte ' Temp buffer
         Dim s As Integer = 1
-        Dim z As ZipInputStream = New ZipInputStream(New FileStream(zipFilename, FileMode.Open, FileAccess.Read))
-        entry = z.GetNextEntry()
-        ' Create base extraction directory
-        Directory.CreateDirectory(ExtractDir)
+        Dim z As ZipInputStream
         Try
+            z = New ZipInputStream(New FileStream(zipFilename, FileMode.Open, FileAccess.Read))
+            entry = z.GetNextEntry()
+            ' Create base extraction directory
+            Directory.CreateDirectory(ExtractDir)
             ' Extract entries
             Do While Not (entry Is Nothing)
                 ' Entries whose resolved path falls outside ExtractDir, such as names climbing
@@ -141,7 +145,7 @@ Public Class Compression
                     End If
                     Try
                         ' Create output stream
-                        extractFilename = New FileStream(ExtractDir + "\" + entry.Name, FileMode.OpenOrCreate, FileAccess.Write)
+                        extractFilename = New FileStream(ExtractDir + "\" + entry.Name, FileMode.Create, FileAccess.Write)
                         ' Dump file to new output stream
                         Dim i As Integer = z.Read(buffer, 0, 4096)
                         Do While i > 0
@@ -150,7 +154,12 @@ Public Class Compression
                         Loop
                         extractFilename.Close()
                     Catch ex As Exception
+                        ' A file that can't be written or read whole fails the extraction.
                         Dim errorMessage As String = ex.Message.ToString()
+                        If Not (extractFilename Is Nothing) Then
+                            extractFilename.Close()
+                        End If
+                        Throw
                     End Try
                 End If
 NextFile:
@@ -171,6 +180,7 @@ NextFile:
             If Not (extractFilename Is Nothing) Then
                 extractFilename.Close()
             End If
+            Throw
         End Try
         ' Release streams
         If Not (z Is Nothing) Then

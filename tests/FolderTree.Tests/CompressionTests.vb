@@ -23,4 +23,13 @@ Public Class CompressionTests
         Assert.Equal({Work & "/a.zip"}, Directory.GetFiles(Work))
     End Sub
 
+    <Fact>
+    Public Sub ExtractingOverALongerFileLeavesOnlyTheEntry()
+        Dim folder As String = MakeFolder("Taxes", "a.txt")
+        Call New Compression().ZipFolder(folder, Work & "/Taxes.zip")
+        File.WriteAllText(folder & "/a.txt", "a longer content of a.txt")
+        Call New Compression().ExtractArchive(Work & "/Taxes.zip", folder)
+        Assert.Equal("content of a.txt", File.ReadAllText(folder & "/a.txt"))
+    End Sub
+
 End Class

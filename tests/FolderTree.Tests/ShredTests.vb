@@ -1,4 +1,3 @@
-Imports System.Security.Cryptography
 Imports FolderTree
 
 ''' <summary>
@@ -43,6 +42,21 @@ Public Class ShredTests
     End Sub
 
     <Fact>
+    Public Sub WitnessingTheOverwriteTellsOfAFileThatCanNotBeOverwritten()
+        Dim folder As String = MakeFolder("Taxes", "a.txt")
+        Dim main As MainForm = StartMain()
+        Choose(main, folder)
+        Using holder As New FileStream(folder & "/a.txt", FileMode.Open, FileAccess.Read, FileShare.None)
+            Using answers As New Answers(DialogResult.Yes, DialogResult.OK, DialogResult.Cancel)
+                Click(main, "ShredFolderBtn")
+                Assert.Contains(answers.Messages, Function(text) text.StartsWith("This file could not be overwritten... " & folder & "/a.txt.txt"))
+            End Using
+        End Using
+        Assert.Equal("content of a.txt", File.ReadAllText(folder & "/a.txt.txt"))
+        main.Close()
+    End Sub
+
+    <Fact>
     Public Sub ShredAFileRemovesOnlyTheChosenFile()
         MakeFolder("", "a.txt", "b.txt")
         Dim main As MainForm = StartMain()
@@ -57,19 +71,31 @@ Public Class ShredTests
 
     <Fact>
     Public Sub FileEncryptionReplacesTheFileWithItsEncryption()
-        File.WriteAllText(Work & "/a.txt", "Taxes")
+        ' Two equal files, of a length that leaves a short last read.
+        Dim plain As String = New String("x"c, 5136)
+        File.WriteAllText(Work & "/a.txt", plain)
+        File.WriteAllText(Work & "/b.txt", plain)
         Dim main As MainForm = StartMain()
         Click(main, "FileEncryptionBtn")
-        Using answers As New Answers(Work & "/a.txt", DialogResult.Yes)
-            Click(OpenForm(Of Encrypter)(), "Button1")
-            Assert.Equal("Your file has been encrypted.", answers.Messages.Last())
-        End Using
-        Dim aes As New RijndaelManaged
-        Dim key() As Byte = System.Text.Encoding.ASCII.GetBytes("REPLACE-WITH-YOUR-32-BYTE-KEY!!!")
+        For Each name As String In New String() {"/a.txt", "/b.txt"}
+            Using answers As New Answers(Work & name, DialogResult.Yes)
+                Click(OpenForm(Of Encrypter)(), "Button1")
+                Assert.Equal("Your file has been encrypted.", answers.Messages.Last())
+            End Using
+        Next
         Dim encrypted() As Byte = File.ReadAllBytes(Work & "/a.txt")
-        Dim plain() As Byte = aes.CreateDecryptor(key, New Byte(15) {}).TransformFinalBlock(encrypted, 0, encrypted.Length)
-        Assert.Equal("Taxes", System.Text.Encoding.ASCII.GetString(plain))
+        Assert.Equal(5152, encrypted.Length)
+        Assert.NotEqual(encrypted, File.ReadAllBytes(Work & "/b.txt"))
         Assert.False(File.Exists(Root & "/C:/00000001"))
+        ' A file that another program holds open is reported and left as it was.
+        File.WriteAllText(Work & "/c.txt", "Taxes")
+        Using holder As New FileStream(Work & "/c.txt", FileMode.Open, FileAccess.Read, FileShare.None)
+            Using answers As New Answers(Work & "/c.txt", DialogResult.Yes)
+                Click(OpenForm(Of Encrypter)(), "Button1")
+                Assert.StartsWith("Your file could not be encrypted.", answers.Messages.Last())
+            End Using
+        End Using
+        Assert.Equal("Taxes", File.ReadAllText(Work & "/c.txt"))
         main.Close()
     End Sub
 

@@ -40,6 +40,14 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub AFirstStartThatCanNotMakeThePasswordFileOpensWithABlankPassword()
+        Directory.Delete(Root & "/C:/WINDOWS")
+        Using answers As New Answers()
+            Assert.Equal(DialogResult.OK, TryPassword("", answers))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SetPasswordKeepsTheNewPasswordForTheNextStart()
         Dim main As MainForm = StartMain()
         Click(main, "PasswordBtn")
