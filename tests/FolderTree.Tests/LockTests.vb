@@ -55,6 +55,21 @@ Public Class LockTests
     End Sub
 
     <Fact>
+    Public Sub UnlockingAFileWithNoWayToDriveCStillRemovesTheRemnants()
+        MakeFolder("", "a.txt")
+        Call New Compression().ZipFile(Work & "/a.txt", Work & "/a.txt.cab")
+        File.Delete(Work & "/a.txt")
+        Dim main As MainForm = StartMain()
+        Directory.Delete(Root & "/C:", True)
+        Using answers As New Answers(DialogResult.Yes, Work & "/a.txt.cab", DialogResult.Yes, DialogResult.No)
+            Click(main, "UnlockFileBtn")
+        End Using
+        Assert.Equal({Work & "/a.txt"}, Directory.GetFileSystemEntries(Work))
+        Assert.Equal("content of a.txt", File.ReadAllText(Work & "/a.txt"))
+        main.Close()
+    End Sub
+
+    <Fact>
     Public Sub LockingAFileBesideItsOlderCabKeepsTheOriginal()
         MakeFolder("", "a.txt")
         Dim main As MainForm = StartMain()
