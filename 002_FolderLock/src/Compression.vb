@@ -154,11 +154,9 @@ Public Class Compression
                         Loop
                         extractFilename.Close()
                     Catch ex As Exception
-                        ' A file that can't be written or read whole fails the extraction.
+                        ' A file that can't be written or read whole fails the extraction; the
+                        ' Catch below closes its stream.
                         Dim errorMessage As String = ex.Message.ToString()
-                        If Not (extractFilename Is Nothing) Then
-                            extractFilename.Close()
-                        End If
                         Throw
                     End Try
                 End If
