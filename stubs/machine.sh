@@ -5,7 +5,7 @@
 # The folder is $CABINETS_ROOT, or ~/Cabinets where that is unset.
 set -e
 here=$(cd "$(dirname "$0")" && pwd)
-exe=$here/../001_FolderTree/src/bin/Debug/net48/FolderTree.exe
+exe=$here/../FolderTree/bin/Debug/net48/FolderTree.exe
 root=${CABINETS_ROOT:-$HOME/Cabinets}
 user=$(id -un)
 
