@@ -10,7 +10,7 @@ Imports System.Net.Mail
 Imports VB = Microsoft.VisualBasic
 Imports IWshRuntimeLibrary
 'Lines above were template code. Lines below added by me.
-Imports VBCompress
+Imports FolderLock
 Imports ICSharpCode.SharpZipLib.Core
 Imports ICSharpCode.SharpZipLib.Zip
 
