@@ -45,7 +45,7 @@ Public Class MainForm
     Dim theProgressBar As New ProgressBar
     ''' <summary>
     ''' The Settings key must exist before this form is created. OpenSubKey returns Nothing for a
-    ''' missing key, and vis1 below reads through optionz during construction.
+    ''' missing key, and hideWithoutAsking below reads through optionz during construction.
     ''' </summary>
     Dim optionz As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Garlarix\Cabinets\Settings", True)
     ''' <summary>
@@ -59,11 +59,11 @@ Public Class MainForm
     ''' </summary>
     Dim optionsForm As New Options
     ''' <summary>
-    ''' vis1 is read once, when the form is constructed. A value of 1 makes every handler re-hide
-    ''' hidden files, system files and extensions without asking, and any other value asks the user
-    ''' first. A later change to "hid" is not seen until restart.
+    ''' hideWithoutAsking is read once, when the form is constructed. A value of 1 makes every
+    ''' handler re-hide hidden files, system files and extensions without asking, and any other value
+    ''' asks the user first. A later change to "hid" is not seen until restart.
     ''' </summary>
-    Dim vis1 = optionz.GetValue("hid")
+    Dim hideWithoutAsking = optionz.GetValue("hid")
 
     Public Declare Function RegOpenKey Lib "advapi32.dll" Alias "RegOpenKeyA" (ByVal hKey As Long, ByVal lpSubKey As String, ByVal phkResult As Long) As Long
     ' Make a change to a values of a key
@@ -105,9 +105,9 @@ Public Class MainForm
         End If
         ' The GetPassword instance is never shown. It is closed and released right after it is
         ' constructed.
-        Dim Wndutils_Password As New GetPassword
-        Wndutils_Password.Close()
-        Wndutils_Password = Nothing
+        Dim passwordForm As New GetPassword
+        passwordForm.Close()
+        passwordForm = Nothing
         ' If the Settings key is missing, RegKey is Nothing and the following reads are skipped by
         ' On Error Resume Next.
         RegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Garlarix\Cabinets\Settings", True)
@@ -132,8 +132,7 @@ Public Class MainForm
                         myShortcut = WShell.CreateShortcut("C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Microsoft\Windows\Start Menu\Programs\Cabinets\Readme.lnk")
                         With myShortcut
                             .TargetPath = "C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\Readme.txt"
-                            ' WindowStyle 1 opens the target in a normal window.
-                            .WindowStyle = 1
+                            .WindowStyle = SW_SHOWNORMAL
                             .Description = "Readme"
                             .IconLocation = "C:\Program Files\Cabinets\icons\Readme.ico"
                             .Save()
@@ -151,7 +150,7 @@ Public Class MainForm
                         myShortcut = WShell.CreateShortcut("C:\Documents and Settings\" + System.Environment.UserName + "\Start Menu\Programs\Cabinets\Readme.lnk")
                         With myShortcut
                             .TargetPath = "C:\Documents and Settings\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\Readme.txt"
-                            .WindowStyle = 1
+                            .WindowStyle = SW_SHOWNORMAL
                             .Description = "Readme"
                             .IconLocation = "C:\Program Files\Cabinets\icons\Readme.ico"
                             .Save()
@@ -263,7 +262,7 @@ Public Class MainForm
     ''' A tree selection is stored in folderpath and thefolder and mirrored into the two textboxes.
     ''' The protect, unprotect, lock-folder and shred-folder handlers all act on folderpath.
     ''' </summary>
-    Private Sub FolderTreeView1_SelectionChanged(ByVal SelectedIndex As Integer, ByVal SelectedNode As String, ByVal FullPath As String) Handles FolderTreeTool1.SelectionChanged
+    Private Sub FolderTreeTool1_SelectionChanged(ByVal SelectedIndex As Integer, ByVal SelectedNode As String, ByVal FullPath As String) Handles FolderTreeTool1.SelectionChanged
         On Error Resume Next
         folderpath = FullPath
         thefolder = SelectedNode
@@ -419,18 +418,18 @@ Public Class MainForm
                     Exit Sub
                 End If
                 thefolder = Trim(thefolder)
-                ' gfg is the last path segment. For example, for
-                ' D:\Work\Misc.{0CD7A5C0-9F37-11CE-AE65-08002B2E1262}, gfg is the whole
+                ' lastSegment is the last path segment. For example, for
+                ' D:\Work\Misc.{0CD7A5C0-9F37-11CE-AE65-08002B2E1262}, lastSegment is the whole
                 ' "Misc.{...}" segment, thename is "Misc", theParentFolder is "D:\Work\" and
                 ' theOutcome is "D:\Work\Misc".
-                Dim gfg As String = Mid(thefolder, InStrRev(thefolder, "\") + 1, Len(thefolder))
+                Dim lastSegment As String = Mid(thefolder, InStrRev(thefolder, "\") + 1, Len(thefolder))
                 ' The name is cut at the first ".{". If the segment has no ".{", InStr returns 0,
                 ' Left is called with -1 and throws, and the Catch block reports that security
                 ' could not be removed.
-                thename = Microsoft.VisualBasic.Left(gfg, InStr(gfg, ".{") - 1)
+                thename = Microsoft.VisualBasic.Left(lastSegment, InStr(lastSegment, ".{") - 1)
                 ' theParentFolder keeps its trailing backslash, which is why theOutcome joins the
                 ' two parts with no separator.
-                theParentFolder = Microsoft.VisualBasic.Left(thefolder, Len(thefolder) - Len(gfg))
+                theParentFolder = Microsoft.VisualBasic.Left(thefolder, Len(thefolder) - Len(lastSegment))
                 theOutcome = theParentFolder & thename
                 ' A folder already holding the plain name is shredded on Yes, so the rename below
                 ' has a free target.
@@ -563,20 +562,20 @@ Public Class MainForm
                 fso.DeleteFile(folderpath + ".zip", True)
             End If
             theProgressBar.PauseProgress(100000)
-            Dim aaa1200 As Integer
-            If aaa1200 = 0 Then
+            Dim progress30Set As Integer
+            If progress30Set = 0 Then
                 theProgressBar.ProgressBar1.Value = 30
             End If
-            aaa1200 = 1
+            progress30Set = 1
             If fso.FolderExists(asideFolder) Then
                 Dim TheShredder As New TheNoErrorShredder
                 TheShredder.ShredFolder(asideFolder, 2)
             End If
-            Dim aaa1201 As Integer
-            If aaa1201 = 0 Then
+            Dim progress40Set As Integer
+            If progress40Set = 0 Then
                 theProgressBar.ProgressBar1.Value = 40
             End If
-            aaa1201 = 1
+            progress40Set = 1
             theProgressBar.PauseProgress(100000)
             ' The hidden zip becomes the locked .cab, for example D:\Work\Taxes.cab. The hidden
             ' attribute set above stays with the file through the rename.
@@ -636,9 +635,9 @@ Public Class MainForm
         OpenFileDialog1.Title = "Locate and select a file."
         OpenFileDialog1.Filter = "Files (*.*)|*.*"
         If OpenFileDialog1.ShowDialog() = DialogResult.Cancel Then
-            ' With vis1 equal to 1, the view is restored silently. Otherwise it is restored only
-            ' when the user answers No.
-            If vis1 = 1 Then
+            ' With hideWithoutAsking equal to 1, the view is restored silently. Otherwise it is restored
+            ' only when the user answers No.
+            If hideWithoutAsking = 1 Then
                 Akey.SetValue("Hidden", 0)
                 Akey.SetValue("ShowSuperHidden", 0)
                 Akey.SetValue("HideFileExt", 1)
@@ -702,7 +701,7 @@ Public Class MainForm
                 End If
                 OpenFileDialog1.Dispose()
                 theProgressBar.PauseProgress(100)
-                If vis1 = 1 Then
+                If hideWithoutAsking = 1 Then
                     Akey.SetValue("Hidden", 0)
                     Akey.SetValue("ShowSuperHidden", 0)
                     Akey.SetValue("HideFileExt", 1)
@@ -749,7 +748,7 @@ Public Class MainForm
         OpenFileDialog1.Title = "Locate and select a locked folder."
         OpenFileDialog1.Filter = "Files (*.*)|*.*"
         If OpenFileDialog1.ShowDialog() = DialogResult.Cancel Then
-            If vis1 = 1 Then
+            If hideWithoutAsking = 1 Then
                 Akey.SetValue("Hidden", 0)
                 Akey.SetValue("ShowSuperHidden", 0)
                 Akey.SetValue("HideFileExt", 1)
@@ -768,7 +767,7 @@ Public Class MainForm
             Me.Show()
         Else
             If MessageBox.Show("Are you certain the selected cabinet file is a locked folder and not a locked file?" + vbNewLine + vbNewLine + "note: If it is a locked file, the file will be unlocked and located in a folder having the same name as the file.", "Are you sure ?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
-                If vis1 = 1 Then
+                If hideWithoutAsking = 1 Then
                     Akey.SetValue("Hidden", 0)
                     Akey.SetValue("ShowSuperHidden", 0)
                     Akey.SetValue("HideFileExt", 1)
@@ -876,7 +875,7 @@ Public Class MainForm
                 theProgressBar.PauseProgress(200000)
                 OpenFileDialog1.Dispose()
                 theProgressBar.PauseProgress(2000)
-                If vis1 = 1 Then
+                If hideWithoutAsking = 1 Then
                     Akey.SetValue("Hidden", 0)
                     Akey.SetValue("ShowSuperHidden", 0)
                     Akey.SetValue("HideFileExt", 1)
@@ -924,7 +923,7 @@ Public Class MainForm
         OpenFileDialog1.Title = "Locate and select the locked file."
         OpenFileDialog1.Filter = "Files (*.*)|*.*"
         If OpenFileDialog1.ShowDialog() = DialogResult.Cancel Then
-            If vis1 = 1 Then
+            If hideWithoutAsking = 1 Then
                 Akey.SetValue("Hidden", 0)
                 Akey.SetValue("ShowSuperHidden", 0)
                 Akey.SetValue("HideFileExt", 1)
@@ -941,7 +940,7 @@ Public Class MainForm
             Me.Show()
         Else
             If MessageBox.Show("Are you certain the selected cabinet file is a locked file, not a locked folder ?", "Are you sure ?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
-                If vis1 = 1 Then
+                If hideWithoutAsking = 1 Then
                     Akey.SetValue("Hidden", 0)
                     Akey.SetValue("ShowSuperHidden", 0)
                     Akey.SetValue("HideFileExt", 1)
@@ -1038,7 +1037,7 @@ Public Class MainForm
                     If z <> 1 Then
                         theProgressBar.Hide()
                         MsgBox("The file you are attempting to unlock appears to actually be a folder, rather than a file. As a result, this process will stop. The folder that has been unlocked is located here... " + ControlChars.NewLine + "     " + ControlChars.NewLine + theUnlockedFolder + ControlChars.NewLine + "     " + ControlChars.NewLine + "You need to make note of the above location and make any corrections you may need to that folder." + ControlChars.NewLine + "     " + ControlChars.NewLine + "Be careful in the future to use the 'Unlock a Folder' button when unlocking a folder.", MsgBoxStyle.Exclamation)
-                        If vis1 = 1 Then
+                        If hideWithoutAsking = 1 Then
                             Akey.SetValue("Hidden", 0)
                             Akey.SetValue("ShowSuperHidden", 0)
                             Akey.SetValue("HideFileExt", 1)
@@ -1093,7 +1092,7 @@ Public Class MainForm
                     MsgBox("Your file has been unlocked and move here... " + theParentFolder + "\" + theExFileName + ControlChars.NewLine + "     " + ControlChars.NewLine + "Any remnants have been shredded, renamed, and removed.", MsgBoxStyle.Information)
                     If fso.FileExists("C:\00010001") Then fso.DeleteFile("C:\00010001", True)
                     If fso.FolderExists("C:\abc123") Then fso.DeleteFolder("C:\abc123", True)
-                    If vis1 = 1 Then
+                    If hideWithoutAsking = 1 Then
                         Akey.SetValue("Hidden", 0)
                         Akey.SetValue("ShowSuperHidden", 0)
                         Akey.SetValue("HideFileExt", 1)
@@ -1124,7 +1123,7 @@ Public Class MainForm
     ''' TheNoErrorShredder, and Cancel does nothing. The window stays minimized while either
     ''' shredder runs.
     ''' </summary>
-    Private Sub DestroyBtn_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles ShredFolderBtn.Click
+    Private Sub ShredFolderBtn_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles ShredFolderBtn.Click
         On Error Resume Next
         Dim ThisDriveName As String = fso.GetDriveName(folderpath)
         If GetDriveType(ThisDriveName) = CD Then
@@ -1243,9 +1242,7 @@ Public Class MainForm
             If fso.FileExists("C:\Program Files\Cabinets\Tray Folder.lnk") Then
                 fso.CopyFile("C:\Program Files\Cabinets\Tray Folder.lnk", "C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Microsoft\Windows\Start Menu\Programs\Cabinets\Tray Folder.lnk", True)
             End If
-            Dim a As String
-            a = "C:\Program Files\Cabinets\Tray Folder.exe"
-            Dim r As Integer = ShellExecute(0, "Open", "C:\Program Files\Cabinets\Tray Folder.exe", vbNullString, "C:\Program Files\Cabinets", SW_SHOWNORMAL)
+            ShellExecute(0, "Open", "C:\Program Files\Cabinets\Tray Folder.exe", vbNullString, "C:\Program Files\Cabinets", SW_SHOWNORMAL)
             If System.IO.File.Exists("C:\Program Files\Cabinets\Tray Folder.lnk") Then
                 On Error Resume Next
                 ' The presence of the Application Data folder for this program is taken as the
@@ -1296,10 +1293,10 @@ Public Class MainForm
             If System.IO.File.Exists("C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Microsoft\Windows\SendTo\My Tray Folder.lnk") Then
                 System.IO.File.Delete("C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Microsoft\Windows\SendTo\My Tray Folder.lnk")
             End If
-            Dim aaa1204 As Integer
-            aaa1204 = 1
-            Do Until aaa1204 = 10000
-                aaa1204 = aaa1204 + 1
+            Dim waitCount As Integer
+            waitCount = 1
+            Do Until waitCount = 10000
+                waitCount = waitCount + 1
             Loop
             MsgBox("If there, the shortcut to Tray Folder in the Start Menu's 'Cabinets' shortcut group has been removed. Any existing 'AutoStart' setting has been removed.", MsgBoxStyle.Information)
             If fso.FileExists("C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Microsoft\Windows\Start Menu\Programs\Cabinets\Tray Folder.lnk") Then
@@ -1403,7 +1400,7 @@ Public Class MainForm
         OpenFileDialog1.Title = "Locate hidden and system files or folders."
         OpenFileDialog1.Filter = "Files (*.*)|*.*"
         If OpenFileDialog1.ShowDialog() = DialogResult.Cancel Then
-            If vis1 = 1 Then
+            If hideWithoutAsking = 1 Then
                 Akey.SetValue("Hidden", 0)
                 Akey.SetValue("ShowSuperHidden", 0)
                 Akey.SetValue("HideFileExt", 1)
@@ -1418,7 +1415,7 @@ Public Class MainForm
             Exit Sub
         End If
         Shell("Explorer " + (OpenFileDialog1.FileName), vbNormalFocus)
-        If vis1 = 1 Then
+        If hideWithoutAsking = 1 Then
             Akey.SetValue("Hidden", 0)
             Akey.SetValue("ShowSuperHidden", 0)
             Akey.SetValue("HideFileExt", 1)
@@ -1549,15 +1546,13 @@ Public Class MainForm
             If System.Environment.OSVersion.Version.Major = 6 Then
                 On Error Resume Next
                 If fso.FileExists("C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\Readme.txt") Then
-                    Dim theFile As String = "C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\Readme.txt"
-                    Dim r As Integer = ShellExecute(0, "Open", "C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\Readme.txt", _
+                    ShellExecute(0, "Open", "C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets\Readme.txt", _
                     vbNullString, "C:\Users\" + System.Environment.UserName + "\AppData\Roaming\Garlarix\Cabinets", SW_SHOWNORMAL)
                 End If
             Else
                 On Error Resume Next
                 If fso.FileExists("C:\Documents and Settings\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\Readme.txt") Then
-                    Dim theFile As String = "C:\Documents and Settings\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\Readme.txt"
-                    Dim r As Integer = ShellExecute(0, "Open", "C:\Documents and Settings\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\Readme.txt", _
+                    ShellExecute(0, "Open", "C:\Documents and Settings\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets\Readme.txt", _
                     vbNullString, "C:\Documents and Settings\" + System.Environment.UserName + "\Application Data\Garlarix\Cabinets", SW_SHOWNORMAL)
                 End If
             End If
