@@ -39,7 +39,7 @@ Public Class TheCheckShredder
     ''' Cancel flag. Once a checkpoint sets it to 1, every function here returns at entry. Nothing
     ''' in this class sets it back to 0.
     ''' </summary>
-    Dim e As Integer
+    Dim cancelled As Integer
     Dim x As Integer
     Dim n As Integer
 #End Region
@@ -64,17 +64,12 @@ Public Class TheCheckShredder
             SetAttr(strFolder, vbNormal) 'Fixes bug which caused errors with wimpy folders.
             ShredSubFolder(strFolder, intOverwriteNum)
             ' After a cancel, the top folder is neither renamed nor deleted.
-            If e = 1 Then
+            If cancelled = 1 Then
                 GoTo Leave
             End If
-            Dim strTopFolder As String
-            Dim strHoldFolder As String
             Dim intOverwriteThis As Integer
-            Dim strOverwrittenFolder As String
-            Dim traceMsg As String
             Dim newUnique As Integer
             'Rename last folder. Keep renaming to next unique number if file exists
-            strTopFolder = strFolder
             theContainer = fso.GetParentFolderName(strFolder)
             newUnique = 10000001
             intOverwriteThis = 1
@@ -109,7 +104,7 @@ Leave:
     ''' Then recurse into subfolders, rename them, and delete them. Files go before subfolders.
     ''' </summary>
     Private Function ShredSubFolder(ByVal strFolder As String, ByVal intOverwriteNum As Integer)
-        If e = 1 Then
+        If cancelled = 1 Then
             Exit Function
         End If
         TheFiles = Directory.GetFiles(strFolder)
@@ -125,11 +120,11 @@ Leave:
             ' this loop.
             VB.Rename(OneFile, OneFile & ".txt")
         Next
-        If e = 1 Then
+        If cancelled = 1 Then
             Exit Function
         End If
         If MessageBox.Show("You can check the items you are removing before clicking 'OK'." & vbCrLf & "     " + vbCrLf + "At this checkpoint, files are being encrypted. Be sure to check in the subfolders if there are subfolders." & vbCrLf & "     " + vbCrLf + "IT WOULD BE BEST TO BE SURE THE FOLDER, AND ALL ITS CONTENTS, ARE CLOSED BEFORE YOU CONTINUE." & vbCrLf & "     " + vbCrLf + "Click 'Cancel', at anytime during this procedure, to stop the overwrite procedure." & vbCrLf & "     " + vbCrLf + "note: Click on the titlebar, hold the mouse down, and drag these message boxes out of the way if you need to.", "Checkpoint!", MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) = DialogResult.Cancel Then
-            e = 1
+            cancelled = 1
             Exit Function
         End If
         ' Re-read the folder so the overwrite pass gets the ".txt" names.
@@ -140,11 +135,11 @@ Leave:
             Call ShredFile(OneFile, intOverwriteNum, True)
             Thread.Sleep(10)
         Next
-        If e = 1 Then
+        If cancelled = 1 Then
             Exit Function
         End If
         If MessageBox.Show("You can check the items you are removing before clicking 'OK'." & vbCrLf & "     " + vbCrLf + "At this checkpoint, files are being overwritten with strings of numbers numbers. Be sure to check in the subfolders if there are subfolders." & vbCrLf & "     " + vbCrLf + "note: Click on the titlebar, hold the mouse down, and drag these message boxes out of the way if you need to.", "Checkpoint!", MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) = DialogResult.Cancel Then
-            e = 1
+            cancelled = 1
             Exit Function
         End If
         ' ShredFile keeps names, so the list read before the overwrite is still valid here.
@@ -153,11 +148,11 @@ Leave:
             Call RenameFiles(OneFile)
             Thread.Sleep(10)
         Next
-        If e = 1 Then
+        If cancelled = 1 Then
             Exit Function
         End If
         If MessageBox.Show("You can check the items you are removing before clicking 'OK'." & vbCrLf & "     " + vbCrLf + "At this checkpoint, files are being renamed. Be sure to check in the subfolders if there are subfolders." & vbCrLf & "     " + vbCrLf + "note: Click on the titlebar, hold the mouse down, and drag these message boxes out of the way if you need to.", "Checkpoint!", MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) = DialogResult.Cancel Then
-            e = 1
+            cancelled = 1
             Exit Function
         End If
         ' Re-read, because RenameFiles gave every file a new numeric name.
@@ -183,11 +178,11 @@ Leave:
         For Each SubFolder In SubFolders
             Call RenameFolders(SubFolder)
         Next
-        If e = 1 Then
+        If cancelled = 1 Then
             Exit Function
         End If
         If MessageBox.Show("You can check the items you are removing before clicking 'OK'." & vbCrLf & "     " + vbCrLf + "At this checkpoint, subfolders are being renamed." & vbCrLf & "     " + vbCrLf + "note: Click on the titlebar, hold the mouse down, and drag these message boxes out of the way if you need to.", "Checkpoint!", MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) = DialogResult.Cancel Then
-            e = 1
+            cancelled = 1
             Exit Function
         End If
         SubFolders = Directory.GetDirectories(strFolder)
@@ -202,15 +197,14 @@ Leave:
     ''' </summary>
     Public Function ShredFile(ByVal strFile As String, ByVal intOverwriteNum As Integer, ByVal blnDisplayError As Boolean)
         'This subroutine overwrites the file with numbers.
-        If e = 1 Then
+        If cancelled = 1 Then
             Exit Function
         End If
         Thread.Sleep(10)
         Dim intFileLength As Long = 0
         Dim intcounters As Integer = 0
-        Dim intScrummy As Long = 0
+        Dim intCharCounter As Long = 0
         Dim bFill(intOverwriteNum) As Byte
-        Dim strOverwrittenFile As String
         Dim intFilenumInteger As Integer = 0
         Try
             SetAttr(strFile, vbNormal)
@@ -228,7 +222,7 @@ Leave:
                 Dim objFilenumStream As FileStream = New FileStream(strFile, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
                 objFilenumStream.Seek(0, SeekOrigin.Begin)
                 Thread.Sleep(10)
-                For intScrummy = 0 To intFileLength - 1
+                For intCharCounter = 0 To intFileLength - 1
                     ' Writes the single byte for this pass, so each pass fills the file with one
                     ' repeated value.
                     objFilenumStream.Write(bFill, intFilenumInteger, 1)
@@ -246,14 +240,10 @@ Leave:
     ''' Same free-number search as ShredFolder, used for subfolders after they have been emptied.
     ''' </summary>
     Public Function RenameFolders(ByVal strFolder As String)
-        If e = 1 Then
+        If cancelled = 1 Then
             Exit Function
         End If
-        Dim strTopFolder As String
-        Dim strHoldFolder As String
         Dim intOverwriteThis As Integer
-        Dim strOverwrittenFolder As String
-        Dim traceMsg As String
         Dim newUnique As Integer
         'Rename last folder. Keep renaming to next unique number if file exists
         theContainer = fso.GetParentFolderName(strFolder)
@@ -272,14 +262,10 @@ Leave:
         End While
     End Function
     Public Function RenameFiles(ByVal strFile As String)
-        If e = 1 Then
+        If cancelled = 1 Then
             Exit Function
         End If
-        Dim strTopFolder As String
-        Dim strHoldFolder As String
         Dim intOverwriteThis As Integer
-        Dim strOverwrittenFolder As String
-        Dim traceMsg As String
         Dim newUnique As Integer
         'Rename the file. Keep renaming to next unique number if file exists
         theContainer = fso.GetParentFolderName(strFile)
