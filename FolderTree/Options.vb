@@ -30,25 +30,25 @@ Public Class Options
     Private Sub Options_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         On Error Resume Next
-        Dim doubleclicktofav As Object
+        Dim hid As Object
         ' Values are saved as the strings "1" and "0", and late binding converts them for the
         ' comparisons with 0 and 1. A missing value or "0" leaves the box at its designer default,
         ' unchecked.
-        If CBool(CBool(optionz.GetValue("hid") = Nothing) Or CBool(optionz.GetValue("hid") = 0)) Then
+        If optionz.GetValue("hid") = Nothing Or optionz.GetValue("hid") = 0 Then
         Else
-            doubleclicktofav = optionz.GetValue("hid", False)
-            If doubleclicktofav = 1 Then
+            hid = optionz.GetValue("hid", False)
+            If hid = 1 Then
                 OptionsCkBox1.Checked = True
             End If
             ' Any stored value other than 1, such as "2", clears the box.
-            If Not (doubleclicktofav = 1) Then
+            If Not (hid = 1) Then
                 OptionsCkBox1.Checked = False
             End If
         End If
 
         On Error Resume Next
         Dim TFpass As Object
-        If CBool(CBool(optionz.GetValue("TFpass") = Nothing) Or CBool(optionz.GetValue("TFpass") = 0)) Then
+        If optionz.GetValue("TFpass") = Nothing Or optionz.GetValue("TFpass") = 0 Then
         Else
             TFpass = optionz.GetValue("TFpass", False)
 
@@ -62,7 +62,7 @@ Public Class Options
 
         On Error Resume Next
         Dim cabtf As Object
-        If CBool(CBool(optionz.GetValue("cabtf") = Nothing) Or CBool(optionz.GetValue("cabtf") = 0)) Then
+        If optionz.GetValue("cabtf") = Nothing Or optionz.GetValue("cabtf") = 0 Then
         Else
             cabtf = optionz.GetValue("cabtf", False)
             If cabtf = 1 Then
@@ -75,7 +75,7 @@ Public Class Options
 
         On Error Resume Next
         Dim noread As Object
-        If CBool(CBool(optionz.GetValue("noread") = Nothing) Or CBool(optionz.GetValue("noread") = 0)) Then
+        If optionz.GetValue("noread") = Nothing Or optionz.GetValue("noread") = 0 Then
         Else
             noread = optionz.GetValue("noread", False)
             If noread = 1 Then
@@ -98,21 +98,21 @@ Public Class Options
         On Error Resume Next
 
         On Error Resume Next
-        Dim doubleclicktofav As Object
-        If CBool(CBool(optionz.GetValue("hid") = Nothing) Or CBool(optionz.GetValue("hid") = 0)) Then
+        Dim hid As Object
+        If optionz.GetValue("hid") = Nothing Or optionz.GetValue("hid") = 0 Then
         Else
-            doubleclicktofav = optionz.GetValue("hid", False)
-            If doubleclicktofav = 1 Then
+            hid = optionz.GetValue("hid", False)
+            If hid = 1 Then
                 OptionsCkBox1.Checked = True
             End If
-            If Not (doubleclicktofav = 1) Then
+            If Not (hid = 1) Then
                 OptionsCkBox1.Checked = False
             End If
         End If
 
         On Error Resume Next
         Dim TFpass As Object
-        If CBool(CBool(optionz.GetValue("TFpass") = Nothing) Or CBool(optionz.GetValue("TFpass") = 0)) Then
+        If optionz.GetValue("TFpass") = Nothing Or optionz.GetValue("TFpass") = 0 Then
         Else
             TFpass = optionz.GetValue("TFpass", False)
 
@@ -126,7 +126,7 @@ Public Class Options
 
         On Error Resume Next
         Dim cabtf As Object
-        If CBool(CBool(optionz.GetValue("cabtf") = Nothing) Or CBool(optionz.GetValue("cabtf") = 0)) Then
+        If optionz.GetValue("cabtf") = Nothing Or optionz.GetValue("cabtf") = 0 Then
         Else
             cabtf = optionz.GetValue("cabtf", False)
             If cabtf = 1 Then
@@ -139,7 +139,7 @@ Public Class Options
 
         On Error Resume Next
         Dim noread As Object
-        If CBool(CBool(optionz.GetValue("noread") = Nothing) Or CBool(optionz.GetValue("noread") = 0)) Then
+        If optionz.GetValue("noread") = Nothing Or optionz.GetValue("noread") = 0 Then
         Else
             noread = optionz.GetValue("noread", False)
             If noread = 1 Then
