@@ -11,19 +11,15 @@ Module FileEncryption
     ''' Each file is encrypted with a key and IV of its own that RijndaelManaged makes at random and
     ''' nothing keeps. False, with the file left as it was, when it could not be encrypted.
     ''' </summary>
-    Function EncryptFile(ByVal strFolder As String) As Boolean
-        Dim inputFileName As String = strFolder
-        Dim outputFileName As String = strFolder
+    Function EncryptFile(ByVal strFile As String) As Boolean
         Dim size As Long
         Dim bytesProcessed As Long = 0
         Dim fsIn As FileStream = Nothing
         Dim fsOut As FileStream = Nothing
         Try
-            Dim Index() As String = outputFileName.Split("\")
-            Dim maximum As Integer = UBound(Index)
             Dim TempFile As String
             TempFile = "C:\00000001"
-            fsIn = New FileStream(inputFileName, FileMode.Open, FileAccess.Read)
+            fsIn = New FileStream(strFile, FileMode.Open, FileAccess.Read)
             fsOut = New FileStream(TempFile, FileMode.OpenOrCreate, FileAccess.Write)
             fsOut.SetLength(0)
             Dim bytebuffer(5128) As Byte
@@ -40,7 +36,7 @@ Module FileEncryption
             cryptostream.Close()
             fsIn.Close()
             fsOut.Close()
-            FileCopy(TempFile, strFolder)
+            FileCopy(TempFile, strFile)
             fso.DeleteFile(TempFile, True)
             Return True
         Catch ex As Exception

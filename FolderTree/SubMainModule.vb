@@ -1,12 +1,12 @@
 Module SubMainModule
 
     Sub Main()
-        Dim tForm As New GetPassword()
+        Dim frmPassword As New GetPassword()
         ' The main window opens only when the password dialog returns OK. Otherwise the program
         ' ends.
-        If tForm.ShowDialog = DialogResult.OK Then
-            Dim realForm As New MainForm()
-            realForm.ShowDialog()
+        If frmPassword.ShowDialog = DialogResult.OK Then
+            Dim frmMain As New MainForm()
+            frmMain.ShowDialog()
         End If
     End Sub
 
