@@ -110,10 +110,9 @@ Public Class Compression
         End Try
     End Sub
     Public Sub ExtractArchive(ByVal zipFilename As String, ByVal ExtractDir As String)
-        Dim extractFilename As FileStream
+        Dim outputStream As FileStream
         Dim entry As ZipEntry = Nothing ' Initial value
         Dim buffer(4096) As Byte ' Temp buffer
-        Dim s As Integer = 1
         Dim z As ZipInputStream
         Try
             z = New ZipInputStream(New FileStream(zipFilename, FileMode.Open, FileAccess.Read))
@@ -145,14 +144,14 @@ Public Class Compression
                     End If
                     Try
                         ' Create output stream
-                        extractFilename = New FileStream(ExtractDir + "\" + entry.Name, FileMode.Create, FileAccess.Write)
+                        outputStream = New FileStream(ExtractDir + "\" + entry.Name, FileMode.Create, FileAccess.Write)
                         ' Dump file to new output stream
                         Dim i As Integer = z.Read(buffer, 0, 4096)
                         Do While i > 0
-                            extractFilename.Write(buffer, 0, i)
+                            outputStream.Write(buffer, 0, i)
                             i = z.Read(buffer, 0, 4096)
                         Loop
-                        extractFilename.Close()
+                        outputStream.Close()
                     Catch ex As Exception
                         ' A file that can't be written or read whole fails the extraction; the
                         ' Catch below closes its stream.
@@ -175,8 +174,8 @@ NextFile:
             If Not (z Is Nothing) Then
                 z.Close()
             End If
-            If Not (extractFilename Is Nothing) Then
-                extractFilename.Close()
+            If Not (outputStream Is Nothing) Then
+                outputStream.Close()
             End If
             Throw
         End Try
@@ -184,8 +183,8 @@ NextFile:
         If Not (z Is Nothing) Then
             z.Close()
         End If
-        If Not (extractFilename Is Nothing) Then
-            extractFilename.Close()
+        If Not (outputStream Is Nothing) Then
+            outputStream.Close()
         End If
     End Sub
     ''' <summary>
